@@ -42,6 +42,7 @@ Public Class Sticker
                 KeyResult.DeleteValue(Filename, True)
             End If
             KeyResult.Close()
+            Filename = ""
         End If
 
         FormsCollection.Forms.Remove(Me)
