@@ -5,8 +5,7 @@
 Friend Class Desk
     Implements IDisposable
 
-    Public Const MemoKey As String = "SOFTWARE\alteTo\Stickers\Memos"
-    Public ReadOnly Folder As String = Path.Combine(Path.GetTempPath(), "stickers-" & System.Guid.NewGuid().ToString("N"))
+    Private ReadOnly Folder As String = Path.Combine(Path.GetTempPath(), "stickers-" & System.Guid.NewGuid().ToString("N"))
     Private ReadOnly StartFolder As String = Environment.CurrentDirectory
     Private ReadOnly Mains As New List(Of MainForm)
 
@@ -51,7 +50,7 @@ Friend Class Desk
     End Function
 
     Public Shared Function MemoValue(ByVal Filename As String) As String
-        Return RegValue(RegistryHive.CurrentUser, MemoKey, Filename)
+        Return RegValue(RegistryHive.CurrentUser, "SOFTWARE\alteTo\Stickers\Memos", Filename)
     End Function
 
     ' Runs Action; each dialog that opens meanwhile is noted by its caption and handed to Answer

@@ -9,7 +9,7 @@ Public Class LicenceTests
         Dim Guid As String = System.Guid.NewGuid().ToString().ToUpper()
         Try
             Assert.True(New Usercheck(Key, Guid).EnableStart)
-            Assert.NotEqual("", RegValue(RegistryHive.ClassesRoot, "Licenses\" & Guid, "64-61-74-65"))
+            Assert.False(String.IsNullOrEmpty(RegValue(RegistryHive.ClassesRoot, "Licenses\" & Guid, "64-61-74-65")))
             SetFirstStart(Guid, 30)
             Assert.True(New Usercheck(Key, Guid).EnableStart)
             SetFirstStart(Guid, 31)
