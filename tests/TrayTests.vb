@@ -69,7 +69,7 @@ Public Class TrayTests
                 Desk.Tray(Main, 0).PerformClick()
                 Assert.Equal("Löschen", Desk.Stickers().Last().menuDelete.Text)
             Finally
-                Registry.CurrentUser.OpenSubKey("SOFTWARE\alteTo\Stickers\Settings", True).DeleteValue("Language", False)
+                Registry.CurrentUser.OpenSubKey("SOFTWARE\alteTo\Stickers\Settings", True)?.DeleteValue("Language", False)
             End Try
         End Using
     End Sub
