@@ -53,6 +53,7 @@ Public Class LanguageSet
         On Error Resume Next
         Dim files() As String = Directory.GetFiles(FilePath, "*.lng")
         FileCount = files.Length
+        ReDim FilenameLNG(FileCount - 1), FullFileName(FileCount - 1)
         For Each filename In files
             FullFileName(index) = Path.GetFileName(filename)
             FilenameLNG(index) = Path.GetFileNameWithoutExtension(FullFileName(index))
@@ -72,35 +73,38 @@ Public Class LanguageSet
         Dim linetag As String
 
 
-        line = lnfile.ReadLine()
-        Do
-            Select Case line
-                Case "[Menu]"
-                    counter = 0
-                    linetag = lnfile.ReadLine
-                    Do Until linetag Is Nothing OrElse linetag.StartsWith("[")
-                        line = linetag
-                        Menuitems(counter) = linetag
-                        counter = counter + 1
+        Try
+            line = lnfile.ReadLine()
+            Do
+                Select Case line
+                    Case "[Menu]"
+                        counter = 0
                         linetag = lnfile.ReadLine
-                    Loop
-                    line = linetag
-                Case "[Dialog]"
-                    counter = 0
-                    linetag = lnfile.ReadLine
-                    Do While Not linetag Is Nothing
+                        Do Until linetag Is Nothing OrElse linetag.StartsWith("[")
+                            line = linetag
+                            Menuitems(counter) = linetag
+                            counter = counter + 1
+                            linetag = lnfile.ReadLine
+                        Loop
                         line = linetag
-                        Dialogtext(counter) = linetag
-                        counter = counter + 1
+                    Case "[Dialog]"
+                        counter = 0
                         linetag = lnfile.ReadLine
-                    Loop
-                    line = linetag
-                Case Else
-                    line = lnfile.ReadLine
-            End Select
+                        Do Until linetag Is Nothing OrElse linetag.StartsWith("[")
+                            line = linetag
+                            Dialogtext(counter) = linetag
+                            counter = counter + 1
+                            linetag = lnfile.ReadLine
+                        Loop
+                        line = linetag
+                    Case Else
+                        line = lnfile.ReadLine
+                End Select
 
-        Loop Until line Is Nothing
-        lnfile.Close()
+            Loop Until line Is Nothing
+        Finally
+            lnfile.Close()
+        End Try
     End Sub
 
 End Class

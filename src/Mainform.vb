@@ -105,6 +105,7 @@ Public Class MainForm
             Me.menuSetLanguage.Enabled = False
             Exit Sub
         Else ' There are some lng files
+            ReDim menuLANG(clsLanguage.LangFilesCount - 1)
             For n = 0 To clsLanguage.LangFilesCount - 1
                 menuLANG(n) = New MenuItem
                 menuLANG(n).Index = n

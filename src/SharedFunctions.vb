@@ -30,6 +30,7 @@ Module SharedFunctions
                 key = ParentKeyHiveLoc.CreateSubKey(SubKeyName)
             End If
             key.SetValue(ValueName, Value)
+            key.Close()
             WriteToRegistry = True
         Catch ex As Exception
             WriteToRegistry = False
@@ -59,6 +60,7 @@ Module SharedFunctions
             rIndex = Location.OpenSubKey(Key)
             If Not rIndex Is Nothing Then
                 RegValue = rIndex.GetValue(ValueName)
+                rIndex.Close()
             End If
         Catch ex As Exception
             ErrInfo = ex.Message

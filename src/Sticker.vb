@@ -140,7 +140,7 @@ Public Class Sticker
 
     Public Sub SetFormEditable()
         'Show Editorfield
-        StickerRTB.Text = lblSticker.Text
+        If StickerRTB.Text <> lblSticker.Text Then StickerRTB.Text = lblSticker.Text
         lblSticker.Hide()
         StickerRTB.Show()
         picboxOK.Show()
@@ -175,7 +175,7 @@ Public Class Sticker
         Dim CurrentSticker As Sticker
         Offset = 20
         For Each CurrentSticker In FormsCollection.Forms
-            If Filename <> CurrentSticker.Filename Then
+            If CurrentSticker IsNot Me Then
                 CurrentSticker.Location = New Point(Me.Location.X + Offset, Me.Location.Y + Offset)
                 CurrentSticker.Size = New Size(CurrentSticker.Size.Width, Me.Size.Height)
                 Offset += 20
