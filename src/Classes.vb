@@ -1,4 +1,3 @@
-Imports System.Messaging
 Imports System.Security.Cryptography
 Imports System.IO
 Imports Microsoft.Win32
