@@ -44,9 +44,9 @@ Public Class LanguageSet
         On Error Resume Next
         Dim filename As String
         Dim index As Integer
-        Dim content As String = ""
+        Dim ErrInfo As String = ""
         'Reading Registry Language Setting
-        REGLanguage = RegValue(RegistryHive.CurrentUser, "SOFTWARE\alteTo\Stickers\Settings", "Language", content)
+        REGLanguage = RegValue(RegistryHive.CurrentUser, "SOFTWARE\alteTo\Stickers\Settings", "Language", ErrInfo)
         If REGLanguage = "" Then REGLanguage = "English"
         Dim FilePath As String = System.Environment.CurrentDirectory
         On Error Resume Next

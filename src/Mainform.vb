@@ -62,7 +62,7 @@ Public Class MainForm
 
     Private Sub OpenMemos()
         Dim Result() As String
-        Dim DefaultValue As String
+        Dim ErrInfo As String
         Dim Filename As String
         Filename = Dir("*.rtf")
         While Filename <> ""
@@ -72,7 +72,7 @@ Public Class MainForm
             Memo.FormBorderStyle = FormBorderStyle.FixedSingle
             SettingString = RegValue(RegistryHive.CurrentUser, _
                                      "SOFTWARE\alteTo\Stickers\Memos", _
-                                     Filename, DefaultValue)
+                                     Filename, ErrInfo)
             If SettingString <> "" Then
                 On Error Resume Next
                 Result = Split(SettingString, ",")

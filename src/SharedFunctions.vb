@@ -55,12 +55,12 @@ Module SharedFunctions
             Case RegistryHive.Users
                 Location = Registry.Users
         End Select
-        Dim rIndex As RegistryKey
+        Dim SubKey As RegistryKey
         Try
-            rIndex = Location.OpenSubKey(Key)
-            If Not rIndex Is Nothing Then
-                RegValue = rIndex.GetValue(ValueName)
-                rIndex.Close()
+            SubKey = Location.OpenSubKey(Key)
+            If Not SubKey Is Nothing Then
+                RegValue = SubKey.GetValue(ValueName)
+                SubKey.Close()
             End If
         Catch ex As Exception
             ErrInfo = ex.Message
