@@ -119,9 +119,8 @@ Public Class Sticker
     End Sub
 
     Private Sub SavePos()
-        Dim Result As Boolean
         If Filename <> "" Then
-            Result = WriteToRegistry(RegistryHive.CurrentUser, _
+            WriteToRegistry(RegistryHive.CurrentUser, _
                                                          "SOFTWARE\alteTo\Stickers\Memos", _
                                                          Filename, _
                                                          Me.Location.X & "," & _
